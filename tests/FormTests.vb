@@ -37,14 +37,21 @@ Public Class FormTests
         Return CType(form.PictureBox2.Image, Bitmap).GetPixel(CInt((x + 0.5) * form.PictureBox2.Width / n), CInt((y + 0.5) * form.PictureBox2.Height / n))
     End Function
 
-    ' A modal file dialog is closed by a timer, leaving the file name that the test set.
+    ' Mono's file dialog can deadlock when it is cancelled while it still lists a large folder, so
+    ' the dialog tests work in a new, small one.
+    Private Shared Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    End Function
+
+    ' A timer cancels the modal file dialog once it shows, as its Cancel button would, leaving the
+    ' file name that the test set.
     Private Shared Sub CloseDialogSoon(ByVal form As Form1)
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms
-                                       If open IsNot form Then
+                                       If open IsNot form AndAlso open.Visible Then
                                            timer.Stop()
-                                           open.Close()
+                                           open.DialogResult = DialogResult.Cancel
                                            Exit For
                                        End If
                                    Next
@@ -151,7 +158,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub SaveAsTextWritesTheCoefficients()
-        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim folder = NewFolder()
         Dim before = Environment.CurrentDirectory
         Environment.CurrentDirectory = folder
         Try
@@ -177,10 +184,12 @@ Public Class FormTests
 
     <Fact>
     Public Sub LoadShowsTheChosenPictureAndCancelKeepsIt()
-        Dim file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".png")
+        Dim folder = NewFolder()
+        Dim file = Path.Combine(folder, "checkerboard.png")
         Checkerboard().Save(file, Imaging.ImageFormat.Png)
         Using form = Shown()
             Dim placeholder = form.PictureBox1.Image
+            form.OpenFileDialog1.InitialDirectory = folder
             CloseDialogSoon(form)
             form.Button4.PerformClick()
             Assert.Same(placeholder, form.PictureBox1.Image)
@@ -197,7 +206,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub SaveWritesTheRightHandPicture()
-        Dim file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".png")
+        Dim file = Path.Combine(NewFolder(), "saved.png")
         Using form = Shown()
             form.PictureBox2.Image = Checkerboard()
             form.SaveFileDialog1.FileName = file
