@@ -43,21 +43,22 @@ Public Class FormTests
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function
 
-    ' A timer cancels the modal file dialog once it shows, as its Cancel button would, leaving the
-    ' file name that the test set.
-    Private Shared Sub CloseDialogSoon(ByVal form As Form1)
+    ' A timer answers the modal dialog once it shows: accept presses its default button, else it is
+    ' cancelled as its Cancel button would. Disposing the timer withdraws the answer.
+    Private Shared Function AnswerDialogSoon(ByVal form As Form1, ByVal accept As Boolean) As Timer
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms
                                        If open IsNot form AndAlso open.Visible Then
                                            timer.Stop()
-                                           open.DialogResult = DialogResult.Cancel
+                                           If accept Then open.AcceptButton.PerformClick() Else open.DialogResult = DialogResult.Cancel
                                            Exit For
                                        End If
                                    Next
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     Private Shared Sub Run(ByVal button As Button, ByVal caption As String)
         button.PerformClick()
@@ -105,7 +106,13 @@ Public Class FormTests
 
     <Fact>
     Public Sub FftShowsTheChosenChannelsSpectrumInBothModes()
-        Using form = Shown(Checkerboard())
+        Using form = Shown(Picture(5, 8, Function(x, y) Color.White))
+            ' fft takes only powers of two: a message, and no transform.
+            AnswerDialogSoon(form, True)
+            form.Button3.PerformClick()
+            Assert.Equal("FFT", form.Button3.Text)
+            Assert.Null(form.PictureBox2.Image)
+            form.PictureBox1.Image = Checkerboard()
             ' Green is constant: one peak, in the centre, and real.
             form.rbGreen.Checked = True
             Run(form.Button3, "FFT")
@@ -122,6 +129,10 @@ Public Class FormTests
             Run(form.Button3, "FFT")
             Assert.Equal(Color.White.ToArgb(), Spectrum(form, 8, 0, 0).ToArgb())
             Assert.Equal(Color.White.ToArgb(), Spectrum(form, 8, 4, 4).ToArgb())
+            ' Blue is zero everywhere, and so is its spectrum.
+            form.rbBlue.Checked = True
+            Run(form.Button3, "FFT")
+            Assert.Equal(Color.Black.ToArgb(), Spectrum(form, 8, 4, 4).ToArgb())
         End Using
     End Sub
 
@@ -130,9 +141,13 @@ Public Class FormTests
         Using form = Shown(Picture(4, 4, Function(x, y) Color.FromArgb(200, 0, 0)))
             Run(form.Button7, "DFT")
             Assert.Equal(Color.White.ToArgb(), Spectrum(form, 4, 0, 0).ToArgb())
-            Assert.Equal(Color.FromArgb(85, 85, 85).ToArgb(), Spectrum(form, 4, 1, 0).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), Spectrum(form, 4, 1, 0).ToArgb())
             Assert.StartsWith("100% completed, remaining time is 0", form.Label1.Text)
             Assert.Equal(0, form.ProgressBar1.Value)
+            ' No red at all: a black spectrum.
+            form.PictureBox1.Image = Picture(4, 4, Function(x, y) Color.Lime)
+            Run(form.Button7, "DFT")
+            Assert.Equal(Color.Black.ToArgb(), Spectrum(form, 4, 0, 0).ToArgb())
         End Using
     End Sub
 
@@ -167,15 +182,26 @@ Public Class FormTests
                                Dim found = File.ReadAllLines("exported.txt").First(Function(l) l.StartsWith(i & " " & j & " "))
                                Return found.Split(" "c).Skip(2).Select(Function(v) Double.Parse(v)).ToArray()
                            End Function
+                ' Before any transform there is nothing to write.
+                form.Button5.PerformClick()
+                Assert.False(File.Exists("exported.txt"))
                 Run(form.Button3, "FFT")
+                ' A larger picture loaded since leaves the last transform's coefficients to write.
+                form.PictureBox1.Image = Picture(8, 8, Function(x, y) Color.White)
                 form.Button5.PerformClick()
                 Assert.Equal(25, File.ReadAllLines("exported.txt").Length)
                 Assert.Equal(200, line(2, 2)(0), 6)
                 Assert.Equal(0, line(2, 2)(1), 6)
                 Assert.Equal(0, line(1, 2)(0), 6)
+                ' 4 wide, 8 high, one red pixel at (1, 1): coefficient (K, L) is 200/32 * e^(-2 pi i (K/4 + L/8)).
+                form.PictureBox1.Image = Picture(4, 8, Function(x, y) Color.FromArgb(If(x = 1 And y = 1, 200, 0), 0, 0))
                 Run(form.Button7, "DFT")
                 form.Button5.PerformClick()
-                Assert.Equal(200 * 9 / 16, line(0, 0)(0), 6)
+                Assert.Equal(45, File.ReadAllLines("exported.txt").Length)
+                Assert.Equal(0, line(1, 0)(0), 6)
+                Assert.Equal(-6.25, line(1, 0)(1), 6)
+                Assert.Equal(6.25 / Math.Sqrt(2), line(0, 1)(0), 6)
+                Assert.Equal(-6.25 / Math.Sqrt(2), line(0, 1)(1), 6)
             End Using
         Finally
             Environment.CurrentDirectory = before
@@ -190,11 +216,11 @@ Public Class FormTests
         Using form = Shown()
             Dim placeholder = form.PictureBox1.Image
             form.OpenFileDialog1.InitialDirectory = folder
-            CloseDialogSoon(form)
+            AnswerDialogSoon(form, False)
             form.Button4.PerformClick()
             Assert.Same(placeholder, form.PictureBox1.Image)
             form.OpenFileDialog1.FileName = file
-            CloseDialogSoon(form)
+            AnswerDialogSoon(form, True)
             form.Button4.PerformClick()
             Dim loaded = CType(form.PictureBox1.Image, Bitmap)
             Assert.Equal(New Size(8, 8), loaded.Size)
@@ -205,12 +231,21 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub SaveWritesTheRightHandPicture()
-        Dim file = Path.Combine(NewFolder(), "saved.png")
+    Public Sub SaveWritesTheRightHandPictureUnlessCancelled()
+        Dim folder = NewFolder()
+        Dim file = Path.Combine(folder, "saved.png")
         Using form = Shown()
-            form.PictureBox2.Image = Checkerboard()
+            form.SaveFileDialog1.InitialDirectory = folder
             form.SaveFileDialog1.FileName = file
-            CloseDialogSoon(form)
+            ' No picture yet: nothing to save, and no dialog.
+            Using AnswerDialogSoon(form, True)
+                form.Button2.PerformClick()
+            End Using
+            form.PictureBox2.Image = Checkerboard()
+            AnswerDialogSoon(form, False)
+            form.Button2.PerformClick()
+            Assert.False(IO.File.Exists(file))
+            AnswerDialogSoon(form, True)
             form.Button2.PerformClick()
             Using saved As New Bitmap(file)
                 For x = 0 To 7
